@@ -416,7 +416,7 @@ Public Class cls_LDraw_Type4Line
     End Function
 
 
-    Private Function Philo_DOTs(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As Double
+    Private Function Philo_DOT(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As Double
         Return v1.X * v2.X + v1.Y * v2.Y + v1.Z * v2.Z
     End Function
 
@@ -424,21 +424,21 @@ Public Class cls_LDraw_Type4Line
     ''' Cross product v1 x v2 as a new point. Example: (1,0,0) x (0,1,0) gives (0,0,1). Swapping the
     ''' arguments flips the sign.
     ''' </summary>
-    Private Function Philo_CROSSs(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As XMPD.cls_LDraw_Point
-        Philo_CROSSs = New cls_LDraw_Point()
-        Philo_CROSSs.X = v1.Y * v2.Z - v1.Z * v2.Y
-        Philo_CROSSs.Y = v1.Z * v2.X - v1.X * v2.Z
-        Philo_CROSSs.Z = v1.X * v2.Y - v1.Y * v2.X
+    Private Function Philo_CROSS(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As XMPD.cls_LDraw_Point
+        Philo_CROSS = New cls_LDraw_Point()
+        Philo_CROSS.X = v1.Y * v2.Z - v1.Z * v2.Y
+        Philo_CROSS.Y = v1.Z * v2.X - v1.X * v2.Z
+        Philo_CROSS.Z = v1.X * v2.Y - v1.Y * v2.X
     End Function
 
     ''' <summary>
     ''' Difference v1 - v2 as a new point; neither input is changed.
     ''' </summary>
-    Private Function Philo_SUBs(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As XMPD.cls_LDraw_Point
-        Philo_SUBs = New cls_LDraw_Point()
-        Philo_SUBs.X = v1.X - v2.X
-        Philo_SUBs.Y = v1.Y - v2.Y
-        Philo_SUBs.Z = v1.Z - v2.Z
+    Private Function Philo_SUB(ByVal v1 As XMPD.cls_LDraw_Point, ByVal v2 As XMPD.cls_LDraw_Point) As XMPD.cls_LDraw_Point
+        Philo_SUB = New cls_LDraw_Point()
+        Philo_SUB.X = v1.X - v2.X
+        Philo_SUB.Y = v1.Y - v2.Y
+        Philo_SUB.Z = v1.Z - v2.Z
     End Function
 
     ''' <summary>
