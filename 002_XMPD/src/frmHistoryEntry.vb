@@ -39,14 +39,14 @@ Public Class frmHistoryEntry
     Private Sub btnAddPreparation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddPreparation.Click
         txAuthor.Text = strdefAuthorUserName
         txChange.Text = "File preparation for LDraw Parts Tracker"
-        txDate.Text = LDraw_GetFormatDateCurrent()
+        DateTimePicker1.Text = LDraw_GetFormatDateCurrent()
         cmdOK_Click(sender, e)
     End Sub
 
     Private Sub btnAddLDDLines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddLDDLines.Click
         txAuthor.Text = "{LEGO Digital Designer}"
         txChange.Text = "Original part shape"
-        txDate.Text = LDraw_GetFormatDateCurrent()
+        DateTimePicker1.Text = LDraw_GetFormatDateCurrent()
         cmdOK_Click(sender, e)
     End Sub
 End Class

@@ -110,8 +110,9 @@ Namespace HistoryEntry
 					closedelemiter = ""
 				End If
 
-				' The picker's display text is used, so the written date follows its format.
-				newentry = dlg.DateTimePicker1.Text & " " & opendelemiter & dlg.txAuthor.Text & closedelemiter & " " & dlg.txChange.Text
+				' The picker's value is written in its custom format; its Text is empty under Mono once
+				' the dialog has closed.
+				newentry = dlg.DateTimePicker1.Value.ToString(dlg.DateTimePicker1.CustomFormat) & " " & opendelemiter & dlg.txAuthor.Text & closedelemiter & " " & dlg.txChange.Text
 				dlg.Dispose()
 
 				Return newentry
