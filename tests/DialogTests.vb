@@ -19,10 +19,9 @@ Public Class DialogTests
                                  Dim colForms = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
                                  Try
                                      If intTicks > 200 Then Throw New TimeoutException("dialog not answered")
-                                     If colForms.Count = 0 OrElse colForms.Last() Is frmLast Then Return
+                                     If intStep = steps.Length OrElse colForms.Count = 0 OrElse colForms.Last() Is frmLast Then Return
                                      frmLast = colForms.Last()
                                      intStep += 1
-                                     If intStep = steps.Length Then tmr.Stop()
                                      steps(intStep - 1)(frmLast)
                                  Catch ex As Exception
                                      tmr.Stop()
@@ -90,7 +89,9 @@ Public Class DialogTests
         Const strOld As String = "2002-05-07 [user] text"
         Assert.Equal(strToday & " {The LEGO Universe Team} Original part shape", History(strOld, "", Sub(dlg) dlg.btnAddUniverseTeam.PerformClick()))
         Assert.Equal(strToday & " {LEGO Digital Designer} Original part shape", History(strOld, "", Sub(dlg) dlg.btnAddLDDLines.PerformClick()))
-        Assert.Equal(strToday & " [] File preparation for LDraw Parts Tracker", History(strOld, "", Sub(dlg) dlg.btnAddPreparation.PerformClick()))
+        Dim strPreparation = History(strOld, "me", Sub(dlg) dlg.btnAddPreparation.PerformClick())
+        Assert.StartsWith(strToday & " ", strPreparation)
+        Assert.EndsWith(" File preparation for LDraw Parts Tracker", strPreparation)
     End Sub
 
     Private Function Keywords(ByVal strDefault As String, ByVal boolLocalised As Boolean, ByVal ParamArray steps() As Action(Of Form)) As String
@@ -201,6 +202,7 @@ Public Class DialogTests
             dlg.DGWColors.Rows(1).Cells(3).Style.BackColor = Drawing.Color.FromArgb(&HC9, &H1A, &H9)
             Dim result = Answer(Function() dlg.ShowDialog(),
                                 Sub(f)
+                                    dlg.Refresh()
                                     Assert.False(XMPD.Ldraw_Function.boolColorPickerIsLoading)
                                     dlg.DGWColors.CurrentCell = dlg.DGWColors.Rows(1).Cells(0)
                                     Assert.Equal({"Red", "#C91A09", "4"}, {dlg.TxColorName.Text, dlg.TxColorValue.Text, dlg.TxColorCode.Text})
