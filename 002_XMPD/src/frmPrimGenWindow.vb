@@ -279,10 +279,11 @@ Public Class frmPrimGenWindow
     End Sub
 
     Private Sub cboxDivisions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboxDivisions.SelectedIndexChanged
+        Dim intPreset As Integer = Me.cboxSegments.SelectedIndex
         Select Case CInt(Me.cboxDivisions.SelectedIndex)
             Case 0
                 Me.NumericUpDownDivisions.Value = 16
-                Select Case CInt(Me.cboxSegments.SelectedIndex)
+                Select Case intPreset
                     Case 0
                         Me.NumericUpDownSegments.Value = 4
                     Case 1
@@ -296,7 +297,7 @@ Public Class frmPrimGenWindow
                 End Select
             Case 1
                 Me.NumericUpDownDivisions.Value = 48
-                Select Case CInt(Me.cboxSegments.SelectedIndex)
+                Select Case intPreset
                     Case 0
                         Me.NumericUpDownSegments.Value = 12
                     Case 1
