@@ -16,7 +16,7 @@ Public Class cls_LDraw_Collection
     Public Sub Add(objdat As cls_LDraw_Line)
         ' The first Add fills the spare slot 0 instead of growing the array. If the first item
         ' added was Nothing, the next Add overwrites it.
-        If (UBound(varArray) = 0 And IsNothing(varArray(0))) Then
+        If (UBound(varArray) = 0 AndAlso IsNothing(varArray(0))) Then
             'wenn nur der vorinitialiserte LeereintragArray[0] = nothing existiert, Array füllen
             varArray(0) = objdat
         Else
@@ -113,7 +113,7 @@ Public Class cls_LDraw_Collection
     ''' <returns>Integer</returns>
     Public ReadOnly Property Count() As Integer
         Get
-            If (UBound(varArray) = 0 And IsNothing(varArray)) Then
+            If (UBound(varArray) = 0 AndAlso IsNothing(varArray(0))) Then
                 Count = 0
             Else
                 Count = UBound(varArray) + 1
