@@ -30,7 +30,8 @@ Namespace PrimGen
         End Enum
 
         ''' <summary>
-        ''' Fractions of the official library, as GenerateName writes them.
+        ''' Fractions of the official library, as GenerateName writes them. The edge lists also
+        ''' serve discs, chords, rings and cones; tori come as quarter, half and full.
         ''' </summary>
         Private Const strEdge16 As String = " 1-16 1-8 3-16 1-4 5-16 3-8 7-16 2-4 9-16 5-8 11-16 3-4 13-16 7-8 4-4 "
         Private Const strEdge48 As String = " 1-48 1-24 1-16 1-12 5-48 1-8 7-48 1-6 3-16 5-24 11-48 1-4 7-24 5-16 1-3 3-8 19-48 5-12 7-16 11-24 2-4 5-8 2-3 3-4 4-4 "
@@ -306,14 +307,14 @@ Namespace PrimGen
             objFile.NameEntry = GenerateName(ePrimitiveType, intDivisions, intSegments, dblSize, dblMinor, dblMajor, eTorusType)
             objFile.Author = Trim(strRealName)
             If Trim(strUserName) <> "" Then objFile.Author = Trim(objFile.Author & " [" & Trim(strUserName) & "]")
-            objFile.BFC = "CERTIFY " & eWinding.ToString
+            objFile.BFC = eWinding.ToString
 
             AddComment(objFile, "0 " & objFile.FileDescription)
             AddComment(objFile, "0 Name: " & objFile.NameEntry)
-            AddComment(objFile, "0 Author: " & objFile.Author)
+            AddComment(objFile, RTrim("0 Author: " & objFile.Author))
             AddComment(objFile, "0 !LDRAW_ORG " & strType)
             AddComment(objFile, "")
-            AddComment(objFile, "0 BFC " & objFile.BFC)
+            AddComment(objFile, "0 BFC CERTIFY " & objFile.BFC)
             AddComment(objFile, "")
             Return objFile
         End Function
@@ -331,15 +332,14 @@ Namespace PrimGen
         ''' </summary>
         Private Sub AddLine(ByVal objFile As cls_LDraw_DATFile2, ByVal eLineType As LDraw_DatLineType, ByVal strColor As String, ByVal eWinding As Winding, ByVal ParamArray objPoints() As cls_LDraw_Point)
             Dim objLine As New cls_LDraw_Line
-            Dim objPoint As cls_LDraw_Point
 
             If eWinding = Winding.CW And (eLineType = LDraw_DatLineType.Triangle Or eLineType = LDraw_DatLineType.Quad) Then Array.Reverse(objPoints)
             objLine.LineType = eLineType
             objLine.LineColor = strColor
-            objLine.Content = CInt(eLineType) & " " & strColor
-            For Each objPoint In objPoints
-                objLine.Content = objLine.Content & " " & objPoint.GetStringPoint(False, 4)
-            Next
+            objLine.LinePoint1 = objPoints(0)
+            objLine.LinePoint2 = objPoints(1)
+            If objPoints.Length > 2 Then objLine.LinePoint3 = objPoints(2)
+            If objPoints.Length > 3 Then objLine.LinePoint4 = objPoints(3)
             objFile.Lines.Add(objLine)
         End Sub
 
