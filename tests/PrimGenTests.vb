@@ -97,6 +97,7 @@ Public Class PrimGenTests
             Assert.Equal(frm.txResult.Text, File.ReadAllText(Path.Combine(strDir, "1-4disc.dat")))
             Assert.Equal(strDir, frm.strLastLowResPath)
         End Using
+        Directory.Delete(strDir, True)
     End Sub
 
     <Fact>
@@ -125,6 +126,7 @@ Public Class PrimGenTests
                                          End Sub, Sub() frm.btnView.PerformClick())
             Assert.Equal("NO VIEWER", strTitle)
         End Using
+        Directory.Delete(strDir, True)
     End Sub
 
     <Fact>
