@@ -64,4 +64,99 @@ Public Class FileModelTests
         Assert.Equal("", objFile.GetLDraw_Org_PartType())
         Assert.Equal("", objFile.BuildTextFile(False, 4, 4, False, Nothing))
     End Sub
+
+    <Fact>
+    Public Sub EmptyAndClearedLinesCollection()
+        Dim colLines As New cls_LDraw_Collection
+        Assert.Equal(0, colLines.Count)
+        Assert.Equal(0, colLines.Clone.Count)
+        colLines.Add(New cls_LDraw_Line)
+        colLines.Remove(1)
+        colLines.Add(New cls_LDraw_Line)
+        Assert.Equal(1, colLines.Count)
+    End Sub
+
+    ''' <summary>
+    ''' A library folder under the temp path with the given files, each "name|text".
+    ''' </summary>
+    Private Function MakeLibrary(ByVal ParamArray strFiles() As String) As String
+        Dim strBase As String = Path.Combine(Path.GetTempPath(), "xmpd_lib_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(strBase, "PARTS"))
+        Directory.CreateDirectory(Path.Combine(strBase, "P"))
+        For Each strFile As String In strFiles
+            File.WriteAllText(Path.Combine(strBase, strFile.Split("|"c)(0)), strFile.Split("|"c)(1))
+        Next
+        xmpd_LdrawBasePath = strBase
+        Return strBase
+    End Function
+
+    Private Function InlineText(ByVal strText As String, ByVal boolwriteComments As Boolean) As String
+        Dim objFile As cls_LDraw_DATFile2 = LDraw_Inline(LDraw_DATFile_Parse(strText, Nothing, Nothing, ""), , 20, boolwriteComments, False)
+        Return objFile.BuildTextFile(False, 3, 3, False, Nothing)
+    End Function
+
+    Private Const strSub As String = "PARTS/sub.dat|0 Sub" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf &
+        "3 16 0 0 0 1 0 0 0 0 1" & vbCrLf & "2 24 0 0 0 1 0 0" & vbCrLf &
+        "4 16 0 0 0 1 0 0 1 0 1 0 0 1" & vbCrLf & "5 16 0 0 0 1 0 0 0 1 0 0 -1 0" & vbCrLf &
+        "1 16 0 5 0 1 0 0 0 1 0 0 0 1 nested.dat"
+    Private Const strNested As String = "P/nested.dat|0 Nested" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & "3 16 0 0 0 0 1 0 0 0 1"
+
+    <Fact>
+    Public Sub InlineReplacesReferencesWithMovedLines()
+        Dim strBase As String = MakeLibrary(strSub, strNested)
+        Dim strText As String = InlineText("0 Parent" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & "1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat", True)
+        ' LDraw_GetTextFileContent ends a file with two line breaks, so each inlined file brings two
+        ' blank lines.
+        Dim strExpected As String = String.Join(vbCrLf, {"0 Parent", "0 BFC CERTIFY CCW",
+            "0 // XMPD Inline Beginn", "0 // Original Line 1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat",
+            "0 Sub", "0 BFC CERTIFY CCW", "3 4 10 0 0 11 0 0 10 0 1", "2 24 10 0 0 11 0 0",
+            "4 4 10 0 0 11 0 0 11 0 1 10 0 1", "5 4 10 0 0 11 0 0 10 1 0 10 -1 0",
+            "0 // XMPD Inline Beginn", "0 // Original Line 1 4 10 5 0 1 0 0 0 1 0 0 0 1 nested.dat",
+            "0 Nested", "0 BFC CERTIFY CCW", "3 4 10 5 0 10 6 0 10 5 1", "", "",
+            "0 // XMPD Inline End", "", "", "", "0 // XMPD Inline End", ""})
+        Assert.Equal(strExpected, strText)
+        Directory.Delete(strBase, True)
+    End Sub
+
+    <Fact>
+    Public Sub MissingSubfileIsKeptOnce()
+        Dim strBase As String = MakeLibrary(strSub, strNested)
+        Dim strText As String = InlineText("1 16 0 0 0 1 0 0 0 1 0 0 0 1 missing.dat" & vbCrLf & "1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat", True)
+        Dim strLines() As String = strText.Split(New String() {vbCrLf}, StringSplitOptions.None)
+        Assert.Equal("0 // XMPD Inline Beginn", strLines(0))
+        Assert.Equal("1 16 0 0 0 1 0 0 0 1 0 0 0 1 missing.dat", strLines(2))
+        Assert.Equal("0 // XMPD Inline End", strLines(3))
+        Assert.Equal(1, strLines.Count(Function(s) s.StartsWith("1 ")))
+        Assert.Equal(3, strLines.Count(Function(s) s = "0 // XMPD Inline Beginn"))
+        Directory.Delete(strBase, True)
+    End Sub
+
+    ''' <summary>
+    ''' The first triangle after inlining the parent line strRef (and strBefore in front of it)
+    ''' over a sub-file with the winding strSubBFC.
+    ''' </summary>
+    Private Function InlinedTriangle(ByVal strBefore As String, ByVal strRef As String, ByVal strSubBFC As String) As String
+        Dim strBase As String = MakeLibrary("PARTS/tri.dat|0 Tri" & vbCrLf & "0 BFC CERTIFY " & strSubBFC & vbCrLf & "3 16 0 0 0 1 0 0 0 0 1", strNested)
+        Dim strText As String = InlineText("0 Parent" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & strBefore & strRef, False)
+        Directory.Delete(strBase, True)
+        Return strText.Split(New String() {vbCrLf}, StringSplitOptions.None).First(Function(s) s.StartsWith("3 "))
+    End Function
+
+    <Fact>
+    Public Sub InlineInvertsByInvertnextDeterminantAndWinding()
+        Const strPlain As String = "1 4 0 0 0 1 0 0 0 1 0 0 0 1 tri.dat"
+        Const strMirror As String = "1 4 0 0 0 -1 0 0 0 1 0 0 0 1 tri.dat"
+        Const strInvert As String = "0 BFC INVERTNEXT" & vbCrLf
+        Assert.Equal("3 4 0 0 0 1 0 0 0 0 1", InlinedTriangle("", strPlain, "CCW"))
+        Assert.Equal("3 4 0 0 0 0 0 1 1 0 0", InlinedTriangle(strInvert, strPlain, "CCW"))
+        Assert.Equal("3 4 0 0 0 0 0 1 -1 0 0", InlinedTriangle("", strMirror, "CCW"))
+        Assert.Equal("3 4 0 0 0 -1 0 0 0 0 1", InlinedTriangle(strInvert, strMirror, "CCW"))
+        Assert.Equal("3 4 0 0 0 0 0 1 1 0 0", InlinedTriangle("", strPlain, "CW"))
+
+        ' An INVERTNEXT is carried down to a nested reference, which ends up inverted once.
+        Dim strBase As String = MakeLibrary(strSub, strNested)
+        Dim strText As String = InlineText("0 Parent" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & "0 BFC INVERTNEXT" & vbCrLf & "1 4 0 0 0 1 0 0 0 1 0 0 0 1 sub.dat", False)
+        Assert.EndsWith("3 4 0 5 0 0 5 1 0 6 0" & vbCrLf & vbCrLf & vbCrLf & vbCrLf, strText)
+        Directory.Delete(strBase, True)
+    End Sub
 End Class

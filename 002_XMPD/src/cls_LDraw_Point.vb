@@ -258,15 +258,16 @@ Public Class cls_LDraw_Point
         Ylng = CDbl(varY)
         Zlng = CDbl(varZ)
         ' The value is formatted with up to 21 optional decimals, and a culture comma is turned
-        ' into a point so LastIndexOf(".") finds the separator.
+        ' into a point so IndexOf(".") finds the separator.
         Dim tmpStringX As String = Xlng.ToString("0.#####################").Replace(",", ".").Trim
         Dim tmpStringY As String = Ylng.ToString("0.#####################").Replace(",", ".").Trim
         Dim tmpStringZ As String = Zlng.ToString("0.#####################").Replace(",", ".").Trim
         ' The decimal count is the characters after the point. For example, "0.0345" has length 6
-        ' and its point at index 1, so 6 - 1 - 1 = 4.
-        If lngMaxDigits < tmpStringX.Length - tmpStringX.LastIndexOf(".") Then lngMaxDigits = tmpStringX.Length - tmpStringX.LastIndexOf(".") - 1
-        If lngMaxDigits < tmpStringY.Length - tmpStringY.LastIndexOf(".") Then lngMaxDigits = tmpStringY.Length - tmpStringY.LastIndexOf(".") - 1
-        If lngMaxDigits < tmpStringZ.Length - tmpStringZ.LastIndexOf(".") Then lngMaxDigits = tmpStringZ.Length - tmpStringZ.LastIndexOf(".") - 1
+        ' and its point at index 1, so 6 - 1 - 1 = 4. A whole number has no point; the one appended
+        ' for the search stands at its end, so "100" counts 0.
+        If lngMaxDigits < tmpStringX.Length - (tmpStringX & ".").IndexOf(".") Then lngMaxDigits = tmpStringX.Length - (tmpStringX & ".").IndexOf(".") - 1
+        If lngMaxDigits < tmpStringY.Length - (tmpStringY & ".").IndexOf(".") Then lngMaxDigits = tmpStringY.Length - (tmpStringY & ".").IndexOf(".") - 1
+        If lngMaxDigits < tmpStringZ.Length - (tmpStringZ & ".").IndexOf(".") Then lngMaxDigits = tmpStringZ.Length - (tmpStringZ & ".").IndexOf(".") - 1
         Return lngMaxDigits
     End Function
 
