@@ -159,4 +159,74 @@ Public Class FileModelTests
         Assert.EndsWith("3 4 0 5 0 0 5 1 0 6 0" & vbCrLf & vbCrLf & vbCrLf & vbCrLf, strText)
         Directory.Delete(strBase, True)
     End Sub
+
+    <Fact>
+    Public Sub ParseMPDFileGivesOneFilePerPart()
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "xmpd_" & Guid.NewGuid.ToString("N") & ".mpd")
+        File.WriteAllText(strFile, "0 FILE main.ldr" & vbCrLf & "0 Main model" & vbCrLf & "1 16 0 0 0 1 0 0 0 1 0 0 0 1 sub.ldr" & vbCrLf &
+                                   "0 FILE sub.ldr" & vbCrLf & "0 Sub model" & vbCrLf & "3 16 0 0 0 1 0 0 0 0 1")
+        Dim objMPD As cls_LDraw_MPD = LDraw_ParseMPDFile(strFile)
+        File.Delete(strFile)
+
+        Assert.Equal(Path.GetFileName(strFile), objMPD.FileName)
+        Assert.Equal(strFile, objMPD.Path)
+        Assert.StartsWith("0 FILE main.ldr", objMPD.FileContent)
+        Assert.Equal(2, objMPD.Datfiles.Count)
+        Assert.Equal("Main model", objMPD.Datfiles(1).FileDescription)
+        Assert.Equal("sub.ldr", objMPD.Datfiles(1).Lines.Item(2).Subfile)
+        Assert.Equal("Sub model", objMPD.Datfiles(2).FileDescription)
+        Assert.Equal(strFile, objMPD.Datfiles(2).Path)
+    End Sub
+
+    <Fact>
+    Public Sub ParseXMPDFileGroupsFilesByMPDName()
+        Dim objXMPD As cls_LDraw_XMPD2 = LDraw_ParseXMPDFile("C:\models\set.xmpd",
+            "0 FILE a.mpd&&main.ldr" & vbCrLf & "0 A main" & vbCrLf &
+            "0 FILE a.mpd&&sub.ldr" & vbCrLf & "0 A sub" & vbCrLf &
+            "0 FILE b.mpd&&main.ldr" & vbCrLf & "0 B main" & vbCrLf)
+
+        Assert.Equal("set.xmpd", objXMPD.FileName)
+        Assert.Equal(2, objXMPD.MPDs.Count)
+        Assert.Equal("a.mpd", objXMPD.MPDs(1).FileName)
+        Assert.Equal(2, objXMPD.MPDs(1).Datfiles.Count)
+        Assert.Equal("A sub", objXMPD.MPDs(1).Datfiles(2).FileDescription)
+        Assert.Equal("b.mpd", objXMPD.MPDs(2).FileName)
+        Assert.Equal("B main", objXMPD.MPDs(2).Datfiles(1).FileDescription)
+    End Sub
+
+    <Fact>
+    Public Sub LDConfigParseReadsColours()
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "xmpd_" & Guid.NewGuid.ToString("N") & ".ldr")
+        File.WriteAllText(strFile, "0 LDraw.org Configuration File" & vbCrLf & "0 Name: LDConfig.ldr" & vbCrLf & "0 // Black" & vbCrLf &
+            "0 !COLOUR Black CODE 0 VALUE #1B2A34 EDGE #808080" & vbCrLf &
+            "0 !COLOUR Chrome_Gold    CODE 334   VALUE #DFC176   EDGE #C2C0BF   CHROME" & vbCrLf &
+            "0 !COLOUR Trans_Clear CODE 47 VALUE #FCFCFC EDGE #C3C3C3 ALPHA 128 LUMINANCE 20 RUBBER" & vbCrLf &
+            "0 !COLOUR Glitter_Trans_Clear CODE 117 VALUE #FFFFFF EDGE 47 ALPHA 128 MATERIAL GLITTER VALUE #FFFFFF FRACTION 0.08 SIZE 1")
+        Dim colColors As cls_LDraw_Colors = LDraw_LDConfigParse(strFile)
+        File.Delete(strFile)
+
+        Assert.Equal(4, colColors.Count)
+        colColors.Sort(New cls_LDraw_Color_ColorCodeComparer)
+        Assert.Equal({0, 47, 117, 334}, colColors.Select(Function(c) c.ColorCode).ToArray)
+        Assert.Equal({"Black", "#1B2A34", "#808080"}, {colColors(0).ColorName, colColors(0).ColorValue, colColors(0).ColorEdge})
+        Assert.False(colColors(0).IsALPHA)
+        Assert.Equal(255S, colColors(0).ALPHA)
+        Assert.True(colColors(1).IsALPHA And colColors(1).RUBBER And Not colColors(1).CHROME)
+        Assert.Equal(128S, colColors(1).ALPHA)
+        Assert.Equal("GLITTER VALUE #FFFFFF FRACTION 0.08 SIZE 1", colColors(2).MATERIAL)
+        Assert.True(colColors(2).IsMATERIAL)
+        Assert.True(colColors(3).CHROME)
+    End Sub
+
+    <Fact>
+    Public Sub GetColorFromDATLineReadsBothFormsOnly()
+        Dim objColor As cls_LDraw_Color = LDraw_GetColorFromDATLine("0 COLOR 14 Yellow 0 255 220 0 255 255 220 0 255")
+        Assert.Equal({"14", "Yellow", "#FFDC00"}, {CStr(objColor.ColorCode), objColor.ColorName, objColor.ColorValue})
+        Assert.Equal(255S, objColor.ALPHA)
+        Assert.Equal("Red", LDraw_GetColorFromDATLine("0 !COLOUR Red CODE 4 VALUE #C91A09 EDGE #333333").ColorName)
+        Assert.Null(LDraw_GetColorFromDATLine("0 // COLOUR"))
+        Assert.Null(LDraw_GetColorFromDATLine("1 16 0 0 0 1 0 0 0 1 0 0 0 1 x.dat"))
+        Assert.Null(LDraw_GetColorFromDATLine("  "))
+        Assert.Null(LDraw_GetColorFromDATLine("0"))
+    End Sub
 End Class
