@@ -140,9 +140,7 @@ Namespace MSVB
 		''' <returns>String with number of length from end or last part.</returns>
 		''' <remarks></remarks>
 		Public Shared Function Right(ByVal str As String, ByVal length As Integer) As String
-			' Unlike Left, a too-short string gives an empty string, e.g. Right("abc", 5) returns
-			' "".
-			If str.Length < length Then Return ""
+			If str.Length < length Then Return str
 			Return str.Substring(str.Length - length)
 		End Function
 		''' <summary>

@@ -118,7 +118,7 @@ Public Module Conversion
 
         ' A file name takes precedence; strFileContent is ignored when both are given.
         If strFileName.Length > 0 Then
-            strContent = File.ReadAllText(strFileName) & vbCrLf
+            strContent = File.ReadAllText(strFileName)
             If Regex.IsMatch(strContent, strRegEx, RegexOptions.Multiline) Then
                 Return False
             Else
@@ -127,7 +127,7 @@ Public Module Conversion
         End If
 
         If strFileContent.Length > 0 Then
-            strContent = strFileContent & vbCrLf
+            strContent = strFileContent
             If Regex.IsMatch(strContent, strRegEx, RegexOptions.Multiline) Then
                 Return False
             Else
