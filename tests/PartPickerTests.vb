@@ -50,11 +50,11 @@ Public Class PartPickerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        tmrDialogs.Stop()
-        RemoveHandler Application.ThreadException, AddressOf RecordThreadException
         For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
             frm.Close()
         Next
+        tmrDialogs.Stop()
+        RemoveHandler Application.ThreadException, AddressOf RecordThreadException
         Environment.SetEnvironmentVariable("LDRAWDIR", strOldLDrawDir)
         XMPD.Ldraw_Function.xmpd_LdrawBasePath = strOldBasePath
         Directory.Delete(strRoot, True)
@@ -74,6 +74,9 @@ Public Class PartPickerTests
     End Sub
 
     Private Sub tmrDialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrDialogs.Tick
+        If objHandled IsNot Nothing AndAlso Not objHandled.Visible Then
+            objHandled = Nothing
+        End If
         Dim frm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot objHandled)
         If frm Is Nothing Then
             Exit Sub
@@ -109,6 +112,10 @@ Public Class PartPickerTests
         frm.Show()
         Return frm
     End Function
+
+    Private Sub RaiseProtected(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
 
     Private Function Listed(ByVal frm As LDFind.frmPartPicker) As List(Of String)
         Return frm.LboxLibrary.Items.Cast(Of Object)().Select(Function(objItem) objItem.ToString()).ToList()
@@ -174,7 +181,7 @@ Public Class PartPickerTests
         frm.TxSearchWords.Text = "plate 1*"
         Assert.Equal({"Plate  1 x  2", "Plate  1 x 10"}, Listed(frm))
         frm.LboxLibrary.Items.Clear()
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.TxSearchWords, {New KeyEventArgs(Keys.Return)})
+        RaiseProtected(frm.TxSearchWords, "OnKeyDown", New KeyEventArgs(Keys.Return))
         Assert.Equal(2, frm.LboxLibrary.Items.Count)
         Assert.Empty(colCaptions.Skip(1))
     End Sub
@@ -257,7 +264,9 @@ Public Class PartPickerTests
         Dim frm = StartPicker(DialogResult.Yes)
         frm.gPathes.Add(strUnofficial)
         frm.chkBoxHideTildeParts.Checked = True
-        frm.btnOK.PerformClick()
+        ' The designer hides OK and Cancel, so their Click is raised directly.
+        RaiseProtected(frm.btnOK, "OnClick", EventArgs.Empty)
+        Application.DoEvents()
         Assert.True(frm.IsDisposed)
         Environment.SetEnvironmentVariable("LDRAWDIR", Nothing)
         frm = StartPicker()
@@ -266,7 +275,8 @@ Public Class PartPickerTests
         Assert.True(frm.chkBoxHideTildeParts.Checked)
         Assert.DoesNotContain("~Moved to 3001", Listed(frm))
         frm.chkBoxHideTildeParts.Checked = False
-        frm.Button1.PerformClick()
+        RaiseProtected(frm.Button1, "OnClick", EventArgs.Empty)
+        Application.DoEvents()
         frm = StartPicker()
         Assert.False(frm.chkBoxHideTildeParts.Checked)
         Assert.Equal({"Build database"}, colCaptions)

@@ -36,7 +36,9 @@ Public Class frmOptions
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Closes without writing anything back; list edits are discarded.
+        ' Closes without writing anything back; list edits are discarded. Close ends ShowDialog
+        ' first: under Mono, Dispose alone leaves the picker disabled.
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -54,6 +56,7 @@ Public Class frmOptions
         Next
         ' Set on every save, even when nothing changed.
         frmPartPicker.boolLibraryNeedsRebuild = True
+        Me.Close()
         Me.Dispose()
     End Sub
 End Class
