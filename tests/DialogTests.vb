@@ -89,9 +89,7 @@ Public Class DialogTests
         Const strOld As String = "2002-05-07 [user] text"
         Assert.Equal(strToday & " {The LEGO Universe Team} Original part shape", History(strOld, "", Sub(dlg) dlg.btnAddUniverseTeam.PerformClick()))
         Assert.Equal(strToday & " {LEGO Digital Designer} Original part shape", History(strOld, "", Sub(dlg) dlg.btnAddLDDLines.PerformClick()))
-        Dim strPreparation = History(strOld, "me", Sub(dlg) dlg.btnAddPreparation.PerformClick())
-        Assert.StartsWith(strToday & " ", strPreparation)
-        Assert.EndsWith(" File preparation for LDraw Parts Tracker", strPreparation)
+        Assert.Equal(strToday & " [me] File preparation for LDraw Parts Tracker", History(strOld, "me", Sub(dlg) dlg.btnAddPreparation.PerformClick()))
     End Sub
 
     Private Function Keywords(ByVal strDefault As String, ByVal boolLocalised As Boolean, ByVal ParamArray steps() As Action(Of Form)) As String

@@ -104,10 +104,10 @@ Public Class FileModelTests
     <Fact>
     Public Sub InlineReplacesReferencesWithMovedLines()
         Dim strBase As String = MakeLibrary(strSub, strNested)
-        Dim strText As String = InlineText("0 Parent" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & "1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat", True)
+        Dim strText As String = InlineText("0 Parent" & vbCrLf & "0 BFC CERTIFY CCW" & vbCrLf & "0 STEP" & vbCrLf & "1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat", True)
         ' LDraw_GetTextFileContent ends a file with two line breaks, so each inlined file brings two
         ' blank lines.
-        Dim strExpected As String = String.Join(vbCrLf, {"0 Parent", "0 BFC CERTIFY CCW",
+        Dim strExpected As String = String.Join(vbCrLf, {"0 Parent", "0 BFC CERTIFY CCW", "0 STEP",
             "0 // XMPD Inline Beginn", "0 // Original Line 1 4 10 0 0 1 0 0 0 1 0 0 0 1 sub.dat",
             "0 Sub", "0 BFC CERTIFY CCW", "3 4 10 0 0 11 0 0 10 0 1", "2 24 10 0 0 11 0 0",
             "4 4 10 0 0 11 0 0 11 0 1 10 0 1", "5 4 10 0 0 11 0 0 10 1 0 10 -1 0",

@@ -152,6 +152,10 @@ Public Class PartPickerTests
         Dim frm = StartPicker(DialogResult.No, DialogResult.OK)
         Assert.Equal({"Build database", "Search cancelled"}, colCaptions)
         Assert.Empty(Listed(frm))
+        ' A search that finds nothing before any preview clears the preview without an error box.
+        frm.TxSearchWords.Text = "brick"
+        Assert.Empty(Listed(frm))
+        Assert.Equal({"Build database", "Search cancelled"}, colCaptions)
     End Sub
 
     <Fact>
@@ -272,6 +276,8 @@ Public Class PartPickerTests
         frm = StartPicker()
         Assert.Equal(strLDraw, XMPD.Ldraw_Function.xmpd_LdrawBasePath)
         Assert.Equal({strUnofficial}, frm.gPathes)
+        ' The added folder's file is not in the database yet and is listed by its description.
+        Assert.Contains("Brick  1 x  1 Special", Listed(frm))
         Assert.True(frm.chkBoxHideTildeParts.Checked)
         Assert.DoesNotContain("~Moved to 3001", Listed(frm))
         frm.chkBoxHideTildeParts.Checked = False

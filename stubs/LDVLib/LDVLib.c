@@ -2,7 +2,8 @@
  * Stand-in for LDVLib.dll, the native 3D viewer library that 002_XMPD/src/LDView/Viewer.vb
  * declares. The real library is a renderer and is not rebuilt here: this one draws nothing.
  * It gives out a handle per viewer, keeps the settings of each handle so they read back as set,
- * reports GL init as done, and loads a model only when the file named exists and can be read.
+ * reports GL init as done, and loads a model only when the file named exists and can be read,
+ * or an empty model for an empty file name.
  * Built by XMPD.vbproj with gcc into libLDVLib.so, which Mono finds for Lib "LDVLib.dll".
  * BOOL values cross as 4-byte ints, Single as float, strings as ANSI char pointers.
  */
@@ -51,6 +52,8 @@ int LDVLoadModel(LDV *viewer, int resetViewport)
 {
     FILE *file;
     (void)resetViewport;
+    if (viewer->filename != NULL && viewer->filename[0] == '\0')
+        return 1; /* an empty file name shows an empty model */
     if (viewer->filename == NULL || (file = fopen(viewer->filename, "rb")) == NULL)
         return 0;
     fgetc(file);

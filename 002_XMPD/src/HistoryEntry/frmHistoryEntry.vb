@@ -36,6 +36,7 @@ Namespace HistoryEntry
 			ChangeFromAuthor = ""
 			Splitter = New String() {" "}
 			dlg = New frmHistoryEntry
+			dlg.strdefAuthorUserName = AuthorUserName
 
 			' An empty entry starts with today's date, the given username and an empty change.
 			If Entry.Length = 0 Then
