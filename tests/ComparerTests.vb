@@ -25,12 +25,13 @@ Public Class ComparerTests
         Assert.False(objSection.Equals(New XMPD.Section("parts")))
         Assert.False(objSection.Equals(New XMPD.Section("Parts", True)))
         Assert.False(objSection.Equals("parts"))
+        Assert.False(objSection.Equals(Nothing))
     End Sub
 
     Private Function SortedBy(objSorter As IComparer, fnValue As Func(Of XMPD.Localisation.TranslationEntry, String)) As String()
         Dim objEntries() As XMPD.Localisation.TranslationEntry = {
-            New XMPD.Localisation.TranslationEntry("Stein", "Brick", "2"),
-            New XMPD.Localisation.TranslationEntry("Achse", "Axle", "3"),
+            New XMPD.Localisation.TranslationEntry("Stein", "Brick", "9"),
+            New XMPD.Localisation.TranslationEntry("Achse", "Axle", "10"),
             New XMPD.Localisation.TranslationEntry("Platte", "Plate", "1")}
         Array.Sort(objEntries, objSorter)
         Return objEntries.Select(fnValue).ToArray
@@ -50,7 +51,7 @@ Public Class ComparerTests
 
     <Fact>
     Public Sub TranslationEntriesSortByNumber()
-        Assert.Equal({"1", "2", "3"}, SortedBy(New XMPD.Localisation.sortNumberASC, Function(t) t.OriginalCounter))
-        Assert.Equal({"3", "2", "1"}, SortedBy(New XMPD.Localisation.sortNumberDESC, Function(t) t.OriginalCounter))
+        Assert.Equal({"1", "9", "10"}, SortedBy(New XMPD.Localisation.sortNumberASC, Function(t) t.OriginalCounter))
+        Assert.Equal({"10", "9", "1"}, SortedBy(New XMPD.Localisation.sortNumberDESC, Function(t) t.OriginalCounter))
     End Sub
 End Class

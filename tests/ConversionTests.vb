@@ -5,6 +5,10 @@ Public Class ConversionTests
         File.WriteAllText(strFile, "0 a" & vbLf & "0 b")
         XMPD.Unix.Conversion.LDraw_UNIX2DOS(strFile)
         Assert.Equal("0 a" & vbCrLf & "0 b" & vbCrLf, File.ReadAllText(strFile))
+        ' A final line break stays a single one, and letters beyond ASCII keep their bytes.
+        File.WriteAllText(strFile, "0 // Müller" & vbLf & "0 b" & vbLf)
+        XMPD.Unix.Conversion.LDraw_UNIX2DOS(strFile)
+        Assert.Equal("0 // Müller" & vbCrLf & "0 b" & vbCrLf, File.ReadAllText(strFile))
         File.Delete(strFile)
     End Sub
 

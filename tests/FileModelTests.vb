@@ -164,7 +164,7 @@ Public Class FileModelTests
     Public Sub ParseMPDFileGivesOneFilePerPart()
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "xmpd_" & Guid.NewGuid.ToString("N") & ".mpd")
         File.WriteAllText(strFile, "0 FILE main.ldr" & vbCrLf & "0 Main model" & vbCrLf & "1 16 0 0 0 1 0 0 0 1 0 0 0 1 sub.ldr" & vbCrLf &
-                                   "0 FILE sub.ldr" & vbCrLf & "0 Sub model" & vbCrLf & "3 16 0 0 0 1 0 0 0 0 1")
+                                   "0 FILE sub.ldr" & vbCrLf & "0 Sub model" & vbCrLf & "0 Name: sub.ldr" & vbCrLf & "3 16 0 0 0 1 0 0 0 0 1")
         Dim objMPD As cls_LDraw_MPD = LDraw_ParseMPDFile(strFile)
         File.Delete(strFile)
 
@@ -176,6 +176,8 @@ Public Class FileModelTests
         Assert.Equal("sub.ldr", objMPD.Datfiles(1).Lines.Item(2).Subfile)
         Assert.Equal("Sub model", objMPD.Datfiles(2).FileDescription)
         Assert.Equal(strFile, objMPD.Datfiles(2).Path)
+        Assert.True(objMPD.Datfiles.Contains("SUB.LDR"))
+        Assert.False(objMPD.Datfiles.Contains("main.ldr"))
     End Sub
 
     <Fact>

@@ -155,6 +155,10 @@ Public Class PartPickerTests
         ' A search that finds nothing before any preview clears the preview without an error box.
         frm.TxSearchWords.Text = "brick"
         Assert.Empty(Listed(frm))
+        ' OK with nothing selected closes the picker like Cancel.
+        RaiseProtected(frm.btnOK, "OnClick", EventArgs.Empty)
+        Application.DoEvents()
+        Assert.True(frm.IsDisposed)
         Assert.Equal({"Build database", "Search cancelled"}, colCaptions)
     End Sub
 
@@ -165,6 +169,13 @@ Public Class PartPickerTests
         Dim frm = StartPicker()
         Assert.Empty(colCaptions)
         Assert.Equal(10, frm.LboxLibrary.Items.Count)
+        ' An index that cannot be read is reported, and the build is offered again.
+        frm.Close()
+        File.WriteAllText(Path.Combine(strSettings, "LDrawLibraryPartHeaderData.xml"), "<Library><FileEntry Partnumber=""x"" IsOfficial=""maybe"" /></Library>")
+        frm = StartPicker(DialogResult.OK, DialogResult.Yes)
+        Assert.Equal({"Error", "Build database"}, colCaptions)
+        Assert.Equal(10, frm.LboxLibrary.Items.Count)
+        Assert.Contains("Brick  2 x  4", File.ReadAllText(Path.Combine(strSettings, "LDrawLibraryPartHeaderData.xml")))
     End Sub
 
     <Fact>

@@ -173,10 +173,10 @@ Public Class frmPartPicker
     End Sub
 
     ''' <summary>
-    ''' Requires a selected item. With none, SelectedItem is Nothing and ToString throws.
+    ''' With no item selected, the result is "", as with Cancel.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
-        gPartPickerResult = LboxLibrary.SelectedItem.ToString()
+        gPartPickerResult = Convert.ToString(LboxLibrary.SelectedItem)
         Close()
     End Sub
 
@@ -581,16 +581,16 @@ Public Class frmPartPicker
     End Function
 
     ''' <summary>
-    ''' Returns an empty dictionary when no index file exists, which Load takes as a request to
-    ''' build one. Returns Nothing when reading fails.
+    ''' Returns an empty dictionary when no index file exists or reading fails, which Load takes
+    ''' as a request to build one.
     ''' </summary>
     Private Function LDraw_LibrarySearchWords_ReadXML(ByVal FilePathOnly As String) As SortedDictionary(Of String, String)
         Dim strFiles, strFileName, strFolder, strKeyWord As String
         Dim library As SortedDictionary(Of String, String)
         Dim strFullPath As String
-        Dim reader As XmlReader
+        Dim reader As XmlReader = Nothing
         Try
-            strFolder = gstrFolder
+            strFolder = FilePathOnly
             strFileName = "LdrawLibrarySearchWords.xml"
             library = New SortedDictionary(Of String, String)
             strKeyWord = ""
@@ -630,7 +630,7 @@ Public Class frmPartPicker
                     ' element.
                     If strKeyWord.Trim().Length > 0 Then
                         ' Add throws on a repeated keyword, which the Catch turns into a message
-                        ' and a Nothing result.
+                        ' and an empty result.
                         library.Add(strKeyWord, strFiles)
                         strFiles = ""
                         strKeyWord = ""
@@ -641,7 +641,8 @@ Public Class frmPartPicker
             Return library
         Catch ex As Exception
             MessageBox.Show("Error in frmPartPicker.PartHeaderLibrary_Read " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Return Nothing
+            If Not IsNothing(reader) Then reader.Close()
+            Return New SortedDictionary(Of String, String)
         End Try
     End Function
 
@@ -880,7 +881,7 @@ Public Class frmPartPicker
         Dim strFileName, strFolder As String
         Dim library As SortedDictionary(Of String, PartFileEntry)
         Dim strKey, strFullPath As String
-        Dim reader As XmlReader
+        Dim reader As XmlReader = Nothing
         Try
             strFolder = gstrFolder
             strFileName = "LDrawLibraryPartHeaderData.xml"
@@ -941,7 +942,7 @@ Public Class frmPartPicker
                     ' next element.
                     If strKey.Trim().Length > 0 Then
                         ' A repeated path makes Add throw. The Catch then shows a message and
-                        ' returns Nothing.
+                        ' returns an empty library.
                         library.Add(strKey, entry)
                         entry = Nothing
                         entry = New PartFileEntry
@@ -953,7 +954,8 @@ Public Class frmPartPicker
             Return library
         Catch ex As Exception
             MessageBox.Show("Error in frmPartPicker.PartHeaderLibrary_Read " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Return Nothing
+            If Not IsNothing(reader) Then reader.Close()
+            Return New SortedDictionary(Of String, PartFileEntry)
         End Try
     End Function
 

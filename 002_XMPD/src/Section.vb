@@ -38,7 +38,7 @@ Public Class Section
 	''' <remarks></remarks>
 	Public Overrides Function Equals(ByVal obj As Object) As Boolean
 		' The exact type must match, so an instance of a derived class never equals a Section.
-		If (obj Is Nothing) Or _
+		If (obj Is Nothing) OrElse _
 		   (Not Me.GetType Is obj.GetType) Then
 			Return False
 		End If

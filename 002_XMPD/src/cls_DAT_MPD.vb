@@ -87,7 +87,8 @@ Public Class cls_LDraw_DATs
 
     Public Function Contains(ByVal strKey As String) As Boolean
 
-        Return Me.mvarDATCollection.Contains(strKey)
+        ' The files are added without keys, so their Name lines are searched, ignoring case.
+        Return Me.mvarDATCollection.Cast(Of cls_LDraw_DATFile2)().Any(Function(objDAT) String.Equals(objDAT.NameEntry, strKey, StringComparison.OrdinalIgnoreCase))
 
     End Function
 

@@ -11,7 +11,7 @@ Partial Public Class frmPrimGenOptions
             If txViewerPath.Text.Trim.Length = 0 Then
                 .InitialDirectory = Directory.GetCurrentDirectory
             Else
-                .InitialDirectory = Path.GetFullPath(txViewerPath.Text)
+                .InitialDirectory = Path.GetDirectoryName(Path.GetFullPath(txViewerPath.Text))
             End If
             .Multiselect = False
             ' Restores the current directory after browsing, so the blank-path case above is not

@@ -670,6 +670,8 @@ Public Class frmPrimGenWindow
             ViewerProcess.Start()
 
         End If
+        ' Disposing releases the handle only; the viewer keeps running.
+        ViewerProcess.Dispose()
     End Sub
 
     Private Sub NumericUpDownSize_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumericUpDownSize.ValueChanged

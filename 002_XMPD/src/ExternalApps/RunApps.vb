@@ -82,6 +82,9 @@ Namespace ExternalApps
 				p.Start()
 			Catch ex As Exception
 				MessageBox.Show("File not Found" & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Finally
+				' Releases the handle only; the started program keeps running.
+				p.Dispose()
 			End Try
 
 		End Sub

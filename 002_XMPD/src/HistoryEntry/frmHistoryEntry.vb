@@ -39,7 +39,7 @@ Namespace HistoryEntry
 			dlg.strdefAuthorUserName = AuthorUserName
 
 			' An empty entry starts with today's date, the given username and an empty change.
-			If Entry.Length = 0 Then
+			If Entry.Trim.Length = 0 Then
 
 				DateOfDrawn = Ldraw_Function.LDraw_GetFormatDateCurrent
 				blockdata = AuthorUserName
@@ -120,6 +120,7 @@ Namespace HistoryEntry
 			End If
 
 			' Any result other than OK gives "", the same as an empty entry.
+			dlg.Dispose()
 			Return ""
 
 		End Function

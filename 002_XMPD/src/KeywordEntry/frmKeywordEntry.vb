@@ -101,6 +101,7 @@ Namespace KeywordEntry
 			End If
 
 			' Any result other than OK gives "", the same as clearing all keywords.
+			dlg.Dispose()
 			Return ""
 
 		End Function

@@ -90,10 +90,10 @@ Namespace Localisation
             Dim carA As TranslationEntry = CType(a, TranslationEntry)
             Dim carB As TranslationEntry = CType(b, TranslationEntry)
 
-            ' Compares text, so in descending order "9" comes before "10".
-            If carA.OriginalCounter < carB.OriginalCounter Then
+            ' The counters are compared as numbers, so in descending order "10" comes before "9".
+            If Val(carA.OriginalCounter) < Val(carB.OriginalCounter) Then
                 Return 1
-            ElseIf carA.OriginalCounter > carB.OriginalCounter Then
+            ElseIf Val(carA.OriginalCounter) > Val(carB.OriginalCounter) Then
                 Return -1
             Else
                 Return 0
@@ -110,11 +110,10 @@ Namespace Localisation
             Dim carA As TranslationEntry = CType(a, TranslationEntry)
             Dim carB As TranslationEntry = CType(b, TranslationEntry)
 
-            ' OriginalCounter is a String, so this compares text, not numbers: "10" sorts before
-            ' "9".
-            If carA.OriginalCounter < carB.OriginalCounter Then
+            ' OriginalCounter is a String; Val compares its numbers, so "9" sorts before "10".
+            If Val(carA.OriginalCounter) < Val(carB.OriginalCounter) Then
                 Return -1
-            ElseIf carA.OriginalCounter > carB.OriginalCounter Then
+            ElseIf Val(carA.OriginalCounter) > Val(carB.OriginalCounter) Then
                 Return 1
             Else
                 Return 0

@@ -49,14 +49,15 @@ Public Module Conversion
 
         'Read the input file
         Try
-            ' Read as ASCII, so bytes above 127 come back as '?' and are written back that way.
-            strFileContent = IO.File.ReadAllText(strFileName, Encoding.ASCII)
+            ' Read as Latin-1, one character a byte, so every byte above 127 is written back unchanged.
+            strFileContent = IO.File.ReadAllText(strFileName, Encoding.GetEncoding(28591))
             ' Splitting on CRLF first keeps existing CRLF pairs from being doubled by the
             ' replacements below.
             lines = strFileContent.Split(seplines2, StringSplitOptions.None)
             For Each line In lines
                 If line.Contains(ControlChars.Cr) Then
-                    Content = Content + line.Replace(ControlChars.Cr, ControlChars.CrLf) + ControlChars.CrLf
+                    ' A piece may mix lone CRs and lone LFs; each of them ends a line.
+                    Content = Content + line.Replace(ControlChars.Cr, ControlChars.Lf).Replace(ControlChars.Lf, ControlChars.CrLf) + ControlChars.CrLf
                 ElseIf line.Contains(ControlChars.Lf) Then
                     Content = Content + line.Replace(ControlChars.Lf, ControlChars.CrLf) + ControlChars.CrLf
                 Else
@@ -66,6 +67,10 @@ Public Module Conversion
                 End If
 
             Next
+            ' A file that already ends with a line break keeps just that one.
+            If strFileContent.EndsWith(ControlChars.Lf) Or strFileContent.EndsWith(ControlChars.Cr) Then
+                Content = Content.Substring(0, Content.Length - 2)
+            End If
         Catch ex As Exception
             MessageBox.Show("Error UNIX2DOS reading. " & ex.Message, "Error in LDraw_UNIX2DOS", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             ' On a read failure the original file is left untouched.
@@ -76,7 +81,7 @@ Public Module Conversion
         Try
             ' The original is overwritten only after the whole content has been written to the
             ' temp file.
-            FileIO.FileSystem.WriteAllText(TempFilePath, Content, False, Encoding.ASCII)
+            FileIO.FileSystem.WriteAllText(TempFilePath, Content, False, Encoding.GetEncoding(28591))
 
             'Copy the tempfile to the original path and name
             File.Copy(TempFilePath, strFileName, True)
