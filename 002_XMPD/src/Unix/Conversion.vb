@@ -57,7 +57,7 @@ Public Module Conversion
             For Each line In lines
                 If line.Contains(ControlChars.Cr) Then
                     ' A piece may mix lone CRs and lone LFs; each of them ends a line.
-                    Content = Content + line.Replace(ControlChars.Cr, ControlChars.Lf).Replace(ControlChars.Lf, ControlChars.CrLf) + ControlChars.CrLf
+                    Content = Content + ForceCRLFLineEndings(line) + ControlChars.CrLf
                 ElseIf line.Contains(ControlChars.Lf) Then
                     Content = Content + line.Replace(ControlChars.Lf, ControlChars.CrLf) + ControlChars.CrLf
                 Else
