@@ -1,4 +1,3 @@
-Imports LDTools.Toolkit
 Imports System.IO
 Imports System.Text
 

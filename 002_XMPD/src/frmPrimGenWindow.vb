@@ -1,4 +1,3 @@
-Imports LDTools.Toolkit
 
 
 ''' <summary>
