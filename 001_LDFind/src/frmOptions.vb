@@ -7,7 +7,6 @@ Public Class frmOptions
     End Sub
 
     Private Sub btnSearchAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearchAdd.Click
-        Dim frmOpenPath As FolderBrowserDialog = New FolderBrowserDialog
         With FolderBrowserDialog1
             .Description = "Additional pathes"
             .ShowNewFolderButton = False
@@ -29,9 +28,8 @@ Public Class frmOptions
     Private Sub frmOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Get Values from base form
         If XMPD.Ldraw_Function.xmpd_LdrawBasePath.Length > 0 Then TxLdrawBasePath.Text = XMPD.Ldraw_Function.xmpd_LdrawBasePath
-        Dim c As Integer = 0
-        For c = 0 To frmPartPicker.gPathes.Count - 1 Step 1
-            LBoxPathes.Items.Add(frmPartPicker.gPathes.Item(c).ToString)
+        For c As Integer = 0 To frmPartPicker.gPathes.Count - 1
+            LBoxPathes.Items.Add(frmPartPicker.gPathes.Item(c))
         Next
     End Sub
 

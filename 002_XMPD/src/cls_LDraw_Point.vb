@@ -249,19 +249,13 @@ Public Class cls_LDraw_Point
     ''' <returns>Integer</returns>
     ''' <remarks>0.3 / 0.30 / 0.300 = 1 ; 0.0345 = 4</remarks>
     Public Function MaxNumberOfDigitsUsed() As Integer
-        Dim Xlng As Double
-        Dim Ylng As Double
-        Dim Zlng As Double
         Dim lngMaxDigits As Integer
         lngMaxDigits = 0
-        Xlng = CDbl(varX)
-        Ylng = CDbl(varY)
-        Zlng = CDbl(varZ)
         ' The value is formatted with up to 21 optional decimals, and a culture comma is turned
         ' into a point so IndexOf(".") finds the separator.
-        Dim tmpStringX As String = Xlng.ToString("0.#####################").Replace(",", ".").Trim
-        Dim tmpStringY As String = Ylng.ToString("0.#####################").Replace(",", ".").Trim
-        Dim tmpStringZ As String = Zlng.ToString("0.#####################").Replace(",", ".").Trim
+        Dim tmpStringX As String = varX.ToString("0.#####################").Replace(",", ".").Trim
+        Dim tmpStringY As String = varY.ToString("0.#####################").Replace(",", ".").Trim
+        Dim tmpStringZ As String = varZ.ToString("0.#####################").Replace(",", ".").Trim
         ' The decimal count is the characters after the point. For example, "0.0345" has length 6
         ' and its point at index 1, so 6 - 1 - 1 = 4. A whole number has no point; the one appended
         ' for the search stands at its end, so "100" counts 0.
@@ -298,7 +292,6 @@ Public Class cls_LDraw_Point
         As cls_LDraw_Point
         ' Me is not read here; the result depends only on the three arguments.
         Dim ReturnV As New cls_LDraw_Point
-        Dim b As cls_LDraw_Point
 
         ' Each component is the dot product of the point with TransX, TransY and TransZ in turn,
         ' plus the offset. For example, the identity matrix with coordinate (10,0,0) moves (1,2,3)
@@ -307,7 +300,6 @@ Public Class cls_LDraw_Point
         ReturnV.Y = (punkt.X * matrix.TransY.X) + (punkt.Y * matrix.TransY.Y) + (punkt.Z * matrix.TransY.Z) + coordinate.Y
         ReturnV.Z = (punkt.X * matrix.TransZ.X) + (punkt.Y * matrix.TransZ.Y) + (punkt.Z * matrix.TransZ.Z) + coordinate.Z
 
-        b = ReturnV
-        Return b
+        Return ReturnV
     End Function
 End Class

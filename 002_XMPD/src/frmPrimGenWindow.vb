@@ -189,14 +189,14 @@ Public Class frmPrimGenWindow
         Dim e_winding As XMPD.PrimGen.Generator.Winding
 
         ' An unselected combo (index -1) leaves e_winding at the enum's zero value.
-        Select Case CInt(Me.cboxBFC.SelectedIndex)
+        Select Case Me.cboxBFC.SelectedIndex
             Case 0
                 e_winding = XMPD.PrimGen.Generator.Winding.CW
             Case 1
                 e_winding = XMPD.PrimGen.Generator.Winding.CCW
         End Select
 
-        Select Case CInt(Me.cboxTorusType.SelectedIndex)
+        Select Case Me.cboxTorusType.SelectedIndex
             Case 0
                 e_torustype = XMPD.PrimGen.Generator.Torustype.Inner
             Case 1
@@ -207,7 +207,7 @@ Public Class frmPrimGenWindow
 
 
         'then, generate the requested result
-        Select Case CInt(Me.cboxPrimitiveType.SelectedIndex)
+        Select Case Me.cboxPrimitiveType.SelectedIndex
 
             ' These cases follow the item order of cboxPrimitiveType. Reordering that list means
             ' changing these cases and those in the save handler.
@@ -279,7 +279,7 @@ Public Class frmPrimGenWindow
 
     Private Sub cboxDivisions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboxDivisions.SelectedIndexChanged
         Dim intPreset As Integer = Me.cboxSegments.SelectedIndex
-        Select Case CInt(Me.cboxDivisions.SelectedIndex)
+        Select Case Me.cboxDivisions.SelectedIndex
             Case 0
                 Me.NumericUpDownDivisions.Value = 16
                 Select Case intPreset
@@ -317,9 +317,9 @@ Public Class frmPrimGenWindow
         btnGenerate_Click(sender, e)
     End Sub
     Private Sub cboxSegments_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboxSegments.SelectedIndexChanged
-        Select Case CInt(Me.cboxSegments.SelectedIndex)
+        Select Case Me.cboxSegments.SelectedIndex
             Case 0
-                Select Case CInt(Me.cboxDivisions.SelectedIndex)
+                Select Case Me.cboxDivisions.SelectedIndex
                     Case 0
                         Me.NumericUpDownSegments.Value = 4
                     Case 1
@@ -332,7 +332,7 @@ Public Class frmPrimGenWindow
                 End Select
 
             Case 1
-                Select Case CInt(Me.cboxDivisions.SelectedIndex)
+                Select Case Me.cboxDivisions.SelectedIndex
                     Case 0
                         Me.NumericUpDownSegments.Value = 8
                     Case 1
@@ -342,7 +342,7 @@ Public Class frmPrimGenWindow
                 End Select
 
             Case 2
-                Select Case CInt(Me.cboxDivisions.SelectedIndex)
+                Select Case Me.cboxDivisions.SelectedIndex
                     Case 0
                         Me.NumericUpDownSegments.Value = 12
                     Case 1
@@ -352,7 +352,7 @@ Public Class frmPrimGenWindow
                 End Select
 
             Case 3
-                Select Case CInt(Me.cboxDivisions.SelectedIndex)
+                Select Case Me.cboxDivisions.SelectedIndex
                     Case 0
                         Me.NumericUpDownSegments.Value = 16
                     Case 1
@@ -391,7 +391,7 @@ Public Class frmPrimGenWindow
         Dim strPrimName As String = ""
         Dim strNewPrimName As String
 
-        Select Case CInt(Me.cboxTorusType.SelectedIndex)
+        Select Case Me.cboxTorusType.SelectedIndex
             Case 0
                 e_SaveToTorusType = XMPD.PrimGen.Generator.Torustype.Inner
             Case 1
@@ -401,7 +401,7 @@ Public Class frmPrimGenWindow
 
         End Select
 
-        Select Case CInt(Me.cboxPrimitiveType.SelectedIndex)
+        Select Case Me.cboxPrimitiveType.SelectedIndex
             Case 0
                 e_PrimGenSuite = XMPD.PrimGen.Generator.PrimitiveType.Circle
             Case 1
@@ -427,7 +427,7 @@ Public Class frmPrimGenWindow
         strPrimName = System.IO.Path.GetFileName(LibGen.GenerateName(e_PrimGenSuite, CInt(Me.NumericUpDownDivisions.Value), CInt(Me.NumericUpDownSegments.Value), CDbl(Me.NumericUpDownSize.Value), CDbl(Me.NumericUpDownMinor.Value), CDbl(Me.NumericUpDownMajor.Value), e_SaveToTorusType))
 
         'this checks what is the range of divisions chosen AND set up things accordingly
-        Select Case CInt(Me.cboxDivisions.SelectedIndex)
+        Select Case Me.cboxDivisions.SelectedIndex
             ' Index 0 is 16 divisions, 1 is 48, and 2 is Custom. Each keeps its own last folder,
             ' updated only when the dialog returns OK.
             Case 0 'low
