@@ -35,8 +35,6 @@ Public Class cls_LDraw_HistoryEntry
 
     Public Sub New(Optional ByVal HistoryLine As String = "")
 
-        Dim strUserStartDelimiter As String = "["
-        Dim strUserEndDelimiter As String = "]"
         Dim tmp_array() As String
         Dim SplitArg() As String = {" "}
         Dim i As Integer
@@ -57,20 +55,16 @@ Public Class cls_LDraw_HistoryEntry
             varDescription = HistoryLine.Substring(HistoryLine.IndexOf("]") + 1).Trim
             varDate = HistoryLine.Substring(0, HistoryLine.IndexOf("[")).Trim
 
-            strUserStartDelimiter = "["
-            strUserEndDelimiter = "]"
-            varStartDelimiter = strUserStartDelimiter
-            varEndDelimiter = strUserEndDelimiter
+            varStartDelimiter = "["
+            varEndDelimiter = "]"
 
         ElseIf HistoryLine.Contains("}") Then
             varUsername = HistoryLine.Substring(HistoryLine.IndexOf("{") + 1, HistoryLine.IndexOf("}") - HistoryLine.IndexOf("{") - 1).Trim
             varDescription = HistoryLine.Substring(HistoryLine.IndexOf("}") + 1).Trim
             varDate = HistoryLine.Substring(0, HistoryLine.IndexOf("{")).Trim
 
-            strUserStartDelimiter = "{"
-            strUserEndDelimiter = "}"
-            varStartDelimiter = strUserStartDelimiter
-            varEndDelimiter = strUserEndDelimiter
+            varStartDelimiter = "{"
+            varEndDelimiter = "}"
 
         Else
             ' With no brackets the first word is the date and the second the user. Fewer than two

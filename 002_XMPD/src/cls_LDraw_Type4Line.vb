@@ -618,13 +618,6 @@ Public Class cls_LDraw_Type4Line
     ''' </summary>
     Public Sub New()
         varDatLineType = LDraw_DatLineType.Quad
-
-        varDatLinePoint1 = New cls_LDraw_Point
-        varDatLinePoint2 = New cls_LDraw_Point
-        varDatLinePoint3 = New cls_LDraw_Point
-        varDatLinePoint4 = New cls_LDraw_Point
-
-        varDatLineType = LDraw_DatLineType.Quad
         varDatLineColor = ""
         varDatLinePoint1 = New cls_LDraw_Point
         varDatLinePoint2 = New cls_LDraw_Point

@@ -238,15 +238,6 @@ Public Class cls_LDraw_Type5Line
     ''' </summary>
     Public Sub New()
         varDatLineType = LDraw_DatLineType.OptLine
-
-
-        varDatLinePoint1 = New cls_LDraw_Point
-        varDatLinePoint2 = New cls_LDraw_Point
-        varDatLinePoint3 = New cls_LDraw_Point
-        varDatLinePoint4 = New cls_LDraw_Point
-
-
-        varDatLineType = LDraw_DatLineType.OptLine
         varDatLineColor = ""
         varDatLinePoint1 = New cls_LDraw_Point
         varDatLinePoint2 = New cls_LDraw_Point

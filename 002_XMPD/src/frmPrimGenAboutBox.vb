@@ -2,12 +2,6 @@ Public NotInheritable Class frmPrimGenAboutBox
 
     Private Sub frmPrimGenAboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Set the title of the form.
-        Dim applicationTitle As String
-        If My.Application.Info.Title <> "" Then
-            applicationTitle = My.Application.Info.Title
-        Else
-            applicationTitle = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
-        End If
         ' The caption always shows the fixed product name, whatever the assembly title holds.
         Me.Text = String.Format("Info about {0}", "PrimGen2")
         ' Initialize all of the text displayed on the About Box.

@@ -10,7 +10,7 @@ Public Class Functions
     ''' </summary>
     Function Theme_Box(Optional Theme As String = "") As String
         Dim i As Integer
-        Dim col As New System.Collections.Specialized.StringCollection
+        Dim col As System.Collections.Specialized.StringCollection
         Dim Ausgabe As String
 
         Dim MYwnd As New frmThemeEntry

@@ -29,13 +29,9 @@ Public Module Conversion
         Dim line As String
         Dim lines() As String
         Dim Content As String = ""
-        Dim seplines1(2) As String
         Dim seplines2(0) As String
         Dim TempFilePath As String
         'Define which characters we look for.
-        seplines1(0) = ControlChars.Lf
-        seplines1(1) = ControlChars.Cr
-        seplines1(2) = ControlChars.CrLf
         seplines2(0) = ControlChars.CrLf
 
         'Find the temp path
@@ -108,7 +104,6 @@ Public Module Conversion
         '           deletes of open files may damage the application
         '************************************************************
 
-        Dim strEnd As String = ""
         Dim strRegEx As String
         Dim strContent As String
 
@@ -144,7 +139,6 @@ Public Module Conversion
         Exit Function
 
 DB_ERR:
-        Dim errObj As ErrObject = Err()
         ' Any error shows a message and returns False.
         MessageBox.Show("Error " & Err.Number & " (" & Err.Description & ") in procedure IsUnixLineEnd of Modul modUNIX")
         Exit Function
