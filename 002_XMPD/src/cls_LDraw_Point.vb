@@ -236,7 +236,7 @@ Public Class cls_LDraw_Point
         Catch ex As Exception
             ' On any error the user sees a message box and the caller gets an empty string instead
             ' of an exception.
-            MessageBox.Show("Error in cls_LDraw_Point in GetStringPoint" & Chr(13) & Chr(10) & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Error in cls_LDraw_Point in GetStringPoint" & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             strResult = ""
         End Try
         GetStringPoint = strResult

@@ -664,7 +664,7 @@ Public Class frmPrimGenWindow
 
             ' The path is wrapped in double quotes so a temp folder containing spaces stays one
             ' argument.
-            ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(Me.strViewer, ChrW(34) & strtemp & ChrW(34))
+            ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(Me.strViewer, ControlChars.Quote & strtemp & ControlChars.Quote)
             ViewerProcess.StartInfo = ProcessStartInfo
             ViewerProcess.Start()
 

@@ -175,8 +175,8 @@ DB_ERR:
         '
         'Outputs:   the modidied UNIX String
 
-        Const LfString As String = Chr(&HA)
-        Const CrString As String = Chr(&HD)
+        Const LfString As String = ControlChars.Lf
+        Const CrString As String = ControlChars.Cr
         Dim zeichen As String
         Dim tmpString As String = ""
         Dim CrFound As Boolean = False
