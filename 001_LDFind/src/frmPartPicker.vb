@@ -979,7 +979,7 @@ Public Class frmPartPicker
         End Try
     End Sub
 
-    Private Sub chkBoxPartOnly_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkBoxHideSubparts.CheckedChanged
+    Private Sub chkBoxHideSubparts_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkBoxHideSubparts.CheckedChanged
         gboolHideSubparts = chkBoxHideSubparts.Checked
         ' A non-empty gResultPartsLst means a search is active, so the filter is reapplied to its
         ' results, otherwise to the full list. A search with no results leaves gResultPartsLst

@@ -84,33 +84,33 @@ Public Class cls_LDraw_Type2Line
     ''' </summary>
     Public Sub Inline(ByVal objOriginalLine As cls_LDraw_Type1Line, Optional ByVal reverse As Boolean = False)
 
-        Dim xY As Double
-        Dim xX As Double
-        Dim xZ As Double
-        Dim xY1 As Double
-        Dim xX1 As Double
-        Dim xZ1 As Double
+        Dim pointX1 As Double
+        Dim pointY1 As Double
+        Dim pointZ1 As Double
+        Dim pointX2 As Double
+        Dim pointY2 As Double
+        Dim pointZ2 As Double
 
         ' Copy both endpoints first. Each new coordinate reads all three old ones, and the fields
         ' are overwritten in place.
-        xY = Me.varDatLinePoint1.X
-        xY1 = Me.varDatLinePoint2.X
-        xX = Me.varDatLinePoint1.Y
-        xX1 = Me.varDatLinePoint2.Y
-        xZ = Me.varDatLinePoint1.Z
-        xZ1 = Me.varDatLinePoint2.Z
+        pointX1 = Me.varDatLinePoint1.X
+        pointX2 = Me.varDatLinePoint2.X
+        pointY1 = Me.varDatLinePoint1.Y
+        pointY2 = Me.varDatLinePoint2.Y
+        pointZ1 = Me.varDatLinePoint1.Z
+        pointZ2 = Me.varDatLinePoint2.Z
 
-        Me.varDatLinePoint1.X = xY * objOriginalLine.TransformMatrix.TransX.X + xX * objOriginalLine.TransformMatrix.TransX.Y + xZ * objOriginalLine.TransformMatrix.TransX.Z + ( _
+        Me.varDatLinePoint1.X = pointX1 * objOriginalLine.TransformMatrix.TransX.X + pointY1 * objOriginalLine.TransformMatrix.TransX.Y + pointZ1 * objOriginalLine.TransformMatrix.TransX.Z + ( _
                    objOriginalLine.Coordinate.X)
-        Me.varDatLinePoint1.Y = xY * objOriginalLine.TransformMatrix.TransY.X + xX * objOriginalLine.TransformMatrix.TransY.Y + xZ * objOriginalLine.TransformMatrix.TransY.Z + ( _
+        Me.varDatLinePoint1.Y = pointX1 * objOriginalLine.TransformMatrix.TransY.X + pointY1 * objOriginalLine.TransformMatrix.TransY.Y + pointZ1 * objOriginalLine.TransformMatrix.TransY.Z + ( _
                    objOriginalLine.Coordinate.Y)
-        Me.varDatLinePoint1.Z = xY * objOriginalLine.TransformMatrix.TransZ.X + xX * objOriginalLine.TransformMatrix.TransZ.Y + xZ * objOriginalLine.TransformMatrix.TransZ.Z + ( _
+        Me.varDatLinePoint1.Z = pointX1 * objOriginalLine.TransformMatrix.TransZ.X + pointY1 * objOriginalLine.TransformMatrix.TransZ.Y + pointZ1 * objOriginalLine.TransformMatrix.TransZ.Z + ( _
                    objOriginalLine.Coordinate.Z)
-        Me.varDatLinePoint2.X = xY1 * objOriginalLine.TransformMatrix.TransX.X + xX1 * objOriginalLine.TransformMatrix.TransX.Y + xZ1 * objOriginalLine.TransformMatrix.TransX.Z + ( _
+        Me.varDatLinePoint2.X = pointX2 * objOriginalLine.TransformMatrix.TransX.X + pointY2 * objOriginalLine.TransformMatrix.TransX.Y + pointZ2 * objOriginalLine.TransformMatrix.TransX.Z + ( _
                    objOriginalLine.Coordinate.X)
-        Me.varDatLinePoint2.Y = xY1 * objOriginalLine.TransformMatrix.TransY.X + xX1 * objOriginalLine.TransformMatrix.TransY.Y + xZ1 * objOriginalLine.TransformMatrix.TransY.Z + ( _
+        Me.varDatLinePoint2.Y = pointX2 * objOriginalLine.TransformMatrix.TransY.X + pointY2 * objOriginalLine.TransformMatrix.TransY.Y + pointZ2 * objOriginalLine.TransformMatrix.TransY.Z + ( _
                    objOriginalLine.Coordinate.Y)
-        Me.varDatLinePoint2.Z = xY1 * objOriginalLine.TransformMatrix.TransZ.X + xX1 * objOriginalLine.TransformMatrix.TransZ.Y + xZ1 * objOriginalLine.TransformMatrix.TransZ.Z + ( _
+        Me.varDatLinePoint2.Z = pointX2 * objOriginalLine.TransformMatrix.TransZ.X + pointY2 * objOriginalLine.TransformMatrix.TransZ.Y + pointZ2 * objOriginalLine.TransformMatrix.TransZ.Z + ( _
                    objOriginalLine.Coordinate.Z)
         '顏色繼承
         If Me.varDatLineColor = "16" Then Me.varDatLineColor = objOriginalLine.LineColor

@@ -101,7 +101,7 @@ Public Class cls_LDraw_Type5Line
     ''' positive, so the result is True.
     ''' </summary>
     Public Function ShowLine() As Boolean
-        Dim tmpReti As Boolean
+        Dim boolApartInX As Boolean
         Dim diffX1 As Double = Me.varDatLinePoint1.X - Me.varDatLinePoint3.X
         Dim diffX2 As Double = Me.varDatLinePoint1.X - Me.varDatLinePoint4.X
         Dim diffX3 As Double = Me.varDatLinePoint2.X - Me.varDatLinePoint3.X
@@ -109,31 +109,31 @@ Public Class cls_LDraw_Type5Line
 
         ' A difference of exactly 0 fails both branches, so a shared X value rules out the X test.
         If diffX1 > 0 And diffX2 > 0 And diffX3 > 0 And diffX4 > 0 Then
-            tmpReti = True
+            boolApartInX = True
         ElseIf diffX1 < 0 And diffX2 < 0 And diffX3 < 0 And diffX4 < 0 Then
-            tmpReti = True
+            boolApartInX = True
         Else
-            tmpReti = False
+            boolApartInX = False
         End If
 
-        Dim tmpRetj As Boolean
+        Dim boolApartInY As Boolean
         Dim diffY1 As Double = Me.varDatLinePoint1.Y - Me.varDatLinePoint3.Y
         Dim diffY2 As Double = Me.varDatLinePoint1.Y - Me.varDatLinePoint4.Y
         Dim diffY3 As Double = Me.varDatLinePoint2.Y - Me.varDatLinePoint3.Y
         Dim diffY4 As Double = Me.varDatLinePoint2.Y - Me.varDatLinePoint4.Y
 
         If diffY1 > 0 And diffY2 > 0 And diffY3 > 0 And diffY4 > 0 Then
-            tmpRetj = True
+            boolApartInY = True
         ElseIf diffY1 < 0 And diffY2 < 0 And diffY3 < 0 And diffY4 < 0 Then
-            tmpRetj = True
+            boolApartInY = True
         Else
-            tmpRetj = False
+            boolApartInY = False
         End If
 
         ' Y is computed even when X already passed; only one of the two needs to hold.
-        If tmpReti Then
+        If boolApartInX Then
             Return True
-        ElseIf tmpRetj Then
+        ElseIf boolApartInY Then
             Return True
         Else
             Return False

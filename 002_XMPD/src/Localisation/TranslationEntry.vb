@@ -11,12 +11,12 @@ Namespace Localisation
 
             ' A non-TranslationEntry element throws InvalidCastException; a Nothing element passes
             ' the cast but throws on property access.
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
-            If carA.NeutralName < carB.NeutralName Then
+            If entryA.NeutralName < entryB.NeutralName Then
                 Return 1
-            ElseIf carA.NeutralName > carB.NeutralName Then
+            ElseIf entryA.NeutralName > entryB.NeutralName Then
                 Return -1
             Else
                 Return 0
@@ -30,13 +30,13 @@ Namespace Localisation
 
         Function Compare(ByVal a As Object, ByVal b As Object) As Integer Implements System.Collections.IComparer.Compare
 
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
             ' The result follows this file's Option Compare setting.
-            If carA.NeutralName < carB.NeutralName Then
+            If entryA.NeutralName < entryB.NeutralName Then
                 Return -1
-            ElseIf carA.NeutralName > carB.NeutralName Then
+            ElseIf entryA.NeutralName > entryB.NeutralName Then
                 Return 1
             Else
                 Return 0
@@ -49,12 +49,12 @@ Namespace Localisation
 
         Function Compare(ByVal a As Object, ByVal b As Object) As Integer Implements System.Collections.IComparer.Compare
 
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
-            If carA.TranslationName < carB.TranslationName Then
+            If entryA.TranslationName < entryB.TranslationName Then
                 Return 1
-            ElseIf carA.TranslationName > carB.TranslationName Then
+            ElseIf entryA.TranslationName > entryB.TranslationName Then
                 Return -1
             Else
                 Return 0
@@ -68,12 +68,12 @@ Namespace Localisation
 
         Function Compare(ByVal a As Object, ByVal b As Object) As Integer Implements System.Collections.IComparer.Compare
 
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
-            If carA.TranslationName < carB.TranslationName Then
+            If entryA.TranslationName < entryB.TranslationName Then
                 Return -1
-            ElseIf carA.TranslationName > carB.TranslationName Then
+            ElseIf entryA.TranslationName > entryB.TranslationName Then
                 Return 1
             Else
                 Return 0
@@ -87,13 +87,13 @@ Namespace Localisation
 
         Function Compare(ByVal a As Object, ByVal b As Object) As Integer Implements System.Collections.IComparer.Compare
 
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
             ' The counters are compared as numbers, so in descending order "10" comes before "9".
-            If Val(carA.OriginalCounter) < Val(carB.OriginalCounter) Then
+            If Val(entryA.OriginalCounter) < Val(entryB.OriginalCounter) Then
                 Return 1
-            ElseIf Val(carA.OriginalCounter) > Val(carB.OriginalCounter) Then
+            ElseIf Val(entryA.OriginalCounter) > Val(entryB.OriginalCounter) Then
                 Return -1
             Else
                 Return 0
@@ -107,13 +107,13 @@ Namespace Localisation
 
         Function Compare(ByVal a As Object, ByVal b As Object) As Integer Implements System.Collections.IComparer.Compare
 
-            Dim carA As TranslationEntry = CType(a, TranslationEntry)
-            Dim carB As TranslationEntry = CType(b, TranslationEntry)
+            Dim entryA As TranslationEntry = CType(a, TranslationEntry)
+            Dim entryB As TranslationEntry = CType(b, TranslationEntry)
 
             ' OriginalCounter is a String; Val compares its numbers, so "9" sorts before "10".
-            If Val(carA.OriginalCounter) < Val(carB.OriginalCounter) Then
+            If Val(entryA.OriginalCounter) < Val(entryB.OriginalCounter) Then
                 Return -1
-            ElseIf Val(carA.OriginalCounter) > Val(carB.OriginalCounter) Then
+            ElseIf Val(entryA.OriginalCounter) > Val(entryB.OriginalCounter) Then
                 Return 1
             Else
                 Return 0
